@@ -20,10 +20,16 @@ Module Db
             .Kategorie = New ArtikelKategorie With {.Name = "Kat " & Eindeutig(), .Stylesheet = stylesheet}}
         a.Sets.Add(New ArtikelSet With {.UnterArtNr = 7, .Stk = 2})
         a.Sets.Add(New ArtikelSet With {.UnterArtNr = 8, .Stk = 1.5D})
-        Using c = Neu()
-            c.Artikeln.Add(a)
-            c.SaveChanges()
-        End Using
+        Speichere(a)
         Return a
     End Function
+
+    Sub Speichere(ParamArray zeilen As Object())
+        Using c = Neu()
+            For Each zeile In zeilen
+                c.Set(zeile.GetType()).Add(zeile)
+            Next
+            c.SaveChanges()
+        End Using
+    End Sub
 End Module

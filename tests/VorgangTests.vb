@@ -16,10 +16,7 @@ Public Class VorgangTests
             .Eigenschaften = New List(Of VorgangEigenschaft) From {
                 New VorgangEigenschaft With {.Name = "Farbe", .Value = "rot"},
                 New VorgangEigenschaft With {.Name = "Gravur", .Value = "Anna"}}}
-        Using c = Neu()
-            c.Vorgaenge.Add(v)
-            c.SaveChanges()
-        End Using
+        Speichere(v)
         Return v
     End Function
 
@@ -61,11 +58,7 @@ Public Class VorgangTests
         Dim land As New Land With {.Name = "Österreich", .Iso2 = "AT", .Iso3 = "AUT"}
         Dim adresse As New AdresseWeitere With {.Idnr = 5, .Name = "A", .Vorname = "", .Firma = "B", .Land = land}
         Dim mitarbeiter As New Mitarbeiter With {.Name = "Huber", .Land = land}
-        Using c = Neu()
-            c.AdressenWeitere.Add(adresse)
-            c.Mitarbeiter.Add(mitarbeiter)
-            c.SaveChanges()
-        End Using
+        Speichere(adresse, mitarbeiter)
         Using c = Neu()
             Dim a = c.AdressenWeitere.Include("Land").Single(Function(x) x.Id = adresse.Id)
             Dim m = c.Mitarbeiter.Include("Land").Single(Function(x) x.Idnr = mitarbeiter.Idnr)
@@ -87,10 +80,7 @@ Public Class VorgangTests
             .GewichtVon = 0, .GewichtBis = 31.5D, .MaxGurtMass = 300, .MaxGewicht = 31.5D, .MinLaenge = 1, .MaxLaenge = 120,
             .MinVolumen = 2, .MaxVolumen = 500, .Laufzeit = "2 Tage", .Notiz = "n", .Zuschlag = True, .EigenesPaket = True,
             .UmsatzVon = 10, .UmsatzBis = 1000}
-        Using c = Neu()
-            c.ArtikelVertriebskosten.Add(k)
-            c.SaveChanges()
-        End Using
+        Speichere(k)
         Using c = Neu()
             Dim geladen = c.ArtikelVertriebskosten.Single(Function(x) x.TKId = k.TKId)
             Dim kopie = geladen.Copy()
@@ -105,11 +95,7 @@ Public Class VorgangTests
     Sub DokumenteUndVars_SpeichernUndLaden()
         Dim d As New Dokumente With {.DokumenteName = "Rechnung", .TabelleName = "buchVorgang", .FilterString = "Typ='RE'", .ErstelltAm = New Date(2026, 3, 1, 8, 30, 0)}
         Dim v As New Vars With {.Name = "Firma " & Eindeutig(), .Wert = "IntraSell"}
-        Using c = Neu()
-            c.Dokumente.Add(d)
-            c.Vars.Add(v)
-            c.SaveChanges()
-        End Using
+        Speichere(d, v)
         Using c = Neu()
             Dim dg = c.Dokumente.Single(Function(x) x.Id = d.Id)
             Assert.Equal({"Rechnung", "buchVorgang", "Typ='RE'"}, {dg.DokumenteName, dg.TabelleName, dg.FilterString})
