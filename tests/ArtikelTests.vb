@@ -1,4 +1,3 @@
-Imports System.Data.Entity
 Imports System.Data.Entity.Validation
 Imports System.Drawing
 Imports Xunit

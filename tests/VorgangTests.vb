@@ -1,4 +1,3 @@
-Imports System.Data.Entity
 Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 Imports Xunit
