@@ -15,8 +15,8 @@ Module Db
     End Function
 
     ''' <summary>Saves an article with a new category and two set components.</summary>
-    Function SpeichereArtikel(Optional style As String = Nothing, Optional stylesheet As String = Nothing) As Artikel
-        Dim a As New Artikel With {.Bezeichnung = "Set Rot", .EAN = Eindeutig(), .PreisNetto = 10.5D, .PreisBrutto = 12.6D, .Style = style,
+    Function SpeichereArtikel(Optional stylesheet As String = Nothing) As Artikel
+        Dim a As New Artikel With {.Bezeichnung = "Set Rot", .EAN = Eindeutig(), .PreisNetto = 10.5D, .PreisBrutto = 12.6D,
             .Kategorie = New ArtikelKategorie With {.Name = "Kat " & Eindeutig(), .Stylesheet = stylesheet}}
         a.Sets.Add(New ArtikelSet With {.UnterArtNr = 7, .Stk = 2})
         a.Sets.Add(New ArtikelSet With {.UnterArtNr = 8, .Stk = 1.5D})
