@@ -74,10 +74,7 @@ Public Class ArtikelTests
             New Land With {.Name = name, .Iso2 = "AUT"},
             New Artikel With {.Bezeichnung = name, .PreisNetto = -1, .Kategorie = New ArtikelKategorie With {.Name = name}}}
         For Each zeile In ungueltig
-            Using c = Neu()
-                c.Set(zeile.GetType()).Add(zeile)
-                Assert.Throws(Of DbEntityValidationException)(Sub() c.SaveChanges())
-            End Using
+            Assert.Throws(Of DbEntityValidationException)(Sub() Speichere(zeile))
         Next
         Using c = Neu()
             Assert.False(c.Laender.Any(Function(l) l.Name = name))
